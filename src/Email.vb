@@ -10,10 +10,19 @@ Module Email
     Public gsSmtpPassword As String = ""
 
     ''' <summary>
-    ''' A new client is built from the module settings on every call. Failures are logged, not
-    ''' raised, so callers cannot tell whether the mail was sent.
+    ''' Sends to every To address in gsTargetEmail, which the Config window asks for separated
+    ''' with ";". Returns True only when the mail went.
     ''' </summary>
-    Public Sub SendEmail(ByVal toAddress As String, ByVal subject As String, ByVal body As String)
+    Public Function SendMyEmail(ByVal subject As String, ByVal body As String) As Boolean
+        Return SendEmail(Replace(gsTargetEmail, ";", ","), subject, body)
+    End Function
+
+    ''' <summary>
+    ''' A new client is built from the module settings on every call. toAddress may hold several
+    ''' addresses separated with commas. Failures are logged, not raised; the result tells whether
+    ''' the mail was sent.
+    ''' </summary>
+    Public Function SendEmail(ByVal toAddress As String, ByVal subject As String, ByVal body As String) As Boolean
         Dim smtpClient As Net.Mail.SmtpClient
 
         Try
@@ -31,10 +40,12 @@ Module Email
             mail.Body = body
 
             smtpClient.Send(mail)
+            Return True
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "SendEmail", ex.Message, Erl)
         End Try
+        Return False
 
-    End Sub
+    End Function
 
 End Module

@@ -127,4 +127,39 @@ Friend Module modProgram
         Return bRetVal
     End Function
 
+    ''' <summary>
+    ''' The domain of this computer's accounts, as it stands before the "\" of My.User.Name.
+    ''' </summary>
+    Public Function GetDomainName() As String
+        Return Environment.UserDomainName
+    End Function
+
+    ''' <summary>
+    ''' The date in the system's regional short-date format, which is how schtasks reads /SD; with
+    ''' the regional short time after it when bIncludeTime is True.
+    ''' </summary>
+    Public Function FormatDateToWindowsAsString(ByVal dDate As Date, ByVal bIncludeTime As Boolean) As String
+        Dim oFormat As Globalization.DateTimeFormatInfo = Globalization.CultureInfo.CurrentCulture.DateTimeFormat
+        Dim sFormat As String = oFormat.ShortDatePattern
+        If bIncludeTime Then sFormat = sFormat & " " & oFormat.ShortTimePattern
+        Return dDate.ToString(sFormat, oFormat)
+    End Function
+
+    ''' <summary>
+    ''' The run of the scheduled task: emails, with the saved settings, what quser prints of the user
+    ''' sessions on this computer.
+    ''' </summary>
+    Public Function SendUserSessionsReport() As Boolean
+        Dim bRetVal As Boolean = False
+        Try
+            Dim sSessions As String = ""
+            If LoadSettings() AndAlso RunMyProcessAndReturnText(Environment.GetFolderPath(Environment.SpecialFolder.System) & "\quser.exe", "", sSessions) Then
+                bRetVal = SendMyEmail("User Sessions on " & Environment.MachineName, sSessions)
+            End If
+        Catch ex As Exception
+            WriteToErrorLog(msModuleName, "SendUserSessionsReport", ex.Message, Erl)
+        End Try
+        Return bRetVal
+    End Function
+
 End Module
