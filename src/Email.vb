@@ -23,7 +23,7 @@ Module Email
     ''' the mail was sent.
     ''' </summary>
     Public Function SendEmail(ByVal toAddress As String, ByVal subject As String, ByVal body As String) As Boolean
-        Dim smtpClient As Net.Mail.SmtpClient
+        Dim smtpClient As Net.Mail.SmtpClient = Nothing
 
         Try
             ' The port string is converted to a number here. An empty or non-numeric port throws
@@ -33,16 +33,20 @@ Module Email
             smtpClient.Credentials = New Net.NetworkCredential(gsSmtpUserName, gsSmtpPassword)
             smtpClient.EnableSsl = gbUseSSL
 
-            Dim mail As Net.Mail.MailMessage = New Net.Mail.MailMessage()
-            mail.To.Add(toAddress)
-            mail.From = New System.Net.Mail.MailAddress(gsSourceEmail)
-            mail.Subject = subject
-            mail.Body = body
+            Using mail As Net.Mail.MailMessage = New Net.Mail.MailMessage()
+                mail.To.Add(toAddress)
+                mail.From = New System.Net.Mail.MailAddress(gsSourceEmail)
+                mail.Subject = subject
+                mail.Body = body
 
-            smtpClient.Send(mail)
+                smtpClient.Send(mail)
+            End Using
             Return True
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "SendEmail", ex.Message, Erl)
+        Finally
+            ' Disposing the client ends the SMTP session and closes its connection.
+            If smtpClient IsNot Nothing Then smtpClient.Dispose()
         End Try
         Return False
 

@@ -142,12 +142,16 @@ Public Class frmConfig
         ' otherwise not show until it finished.
         Me.Refresh()
 
-        ' Only a True result updates the status. Otherwise the sending text stays.
+        ' The status shows whether the mail went; the error log tells why it did not.
         If Email.SendMyEmail("This is a test", "test") = True Then
 
             Me.lblStatus.Text = "Status: Email Sent."
 
             Me.Refresh()
+
+        Else
+
+            Me.lblStatus.Text = "Status: Email Failed."
 
         End If
 

@@ -25,9 +25,9 @@ Public Class frmScheduleShutDown
 
             Dim search = New System.Management.ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_UserAccount")
             For Each user As System.Management.ManagementObject In search.Get
-                ' Entries use the same DOMAIN\name form as My.User.Name, so the match below can
-                ' preselect the current user.
-                Me.cboUserName.Items.Add(sDomainName + "\" + user.Item("Name").ToString)
+                ' Each entry is the account's own DOMAIN\name, the form of My.User.Name, so the match
+                ' below can preselect the current user.
+                Me.cboUserName.Items.Add(user.Item("Domain").ToString + "\" + user.Item("Name").ToString)
             Next
 
             For i As Integer = 0 To Me.cboUserName.Items.Count - 1

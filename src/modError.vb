@@ -33,9 +33,12 @@ Friend Module modError
 
             ' Each entry already ends in a blank line after the dashes; this adds one more line
             ' break between entries.
-            objStreamWriter.Write(sMsg & vbCrLf)
-            objStreamWriter.Flush()
-            objStreamWriter.Close()
+            Try
+                objStreamWriter.Write(sMsg & vbCrLf)
+                objStreamWriter.Flush()
+            Finally
+                objStreamWriter.Close()
+            End Try
             objStreamWriter = Nothing
 
             bRetval = True

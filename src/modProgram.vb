@@ -96,6 +96,7 @@ Friend Module modProgram
                 ' pipe. The timeout then applies only after the output closes.
                 sTextReturned = objProcess.StandardOutput.ReadToEnd()
                 objProcess.WaitForExit(TimeOutInSeconds)
+                objProcess.Dispose()
                 objProcess = Nothing
                 bRetVal = True
             Catch ex As Exception

@@ -96,12 +96,12 @@ Public Class ConfigWindowTests
     End Sub
 
     <Fact>
-    Public Sub RefusedTestEmailKeepsTheSendingStatusAndLogsWhy()
+    Public Sub RefusedTestEmailShowsTheFailureAndLogsWhy()
         SetSettings("127.0.0.1", CStr(FreePort()), "", "", "from@mail.example", "to@mail.example", False)
         SaveSettings()
         Using oForm As frmConfig = OpenConfig()
             oForm.cmdSendEmail.PerformClick()
-            Assert.Equal("Status: Sending email...", oForm.lblStatus.Text)
+            Assert.Equal("Status: Email Failed.", oForm.lblStatus.Text)
         End Using
         Assert.Contains("Routine: SendEmail", ErrorLog())
     End Sub

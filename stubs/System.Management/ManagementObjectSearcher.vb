@@ -1,6 +1,6 @@
 ' Stand-in for Windows' WMI (System.Management) where the build isn't on Windows. It holds only what
 ' the program calls, and answers SELECT * FROM Win32_UserAccount with this machine's local accounts,
-' read from the passwd database.
+' read from the passwd database, each with the computer's name as its domain.
 Imports System.IO
 
 Namespace System.Management
@@ -26,6 +26,7 @@ Namespace System.Management
                 If sFields.Length > 1 AndAlso sFields(0) <> "" AndAlso Not sLine.StartsWith("#") Then
                     Dim oAccount As New ManagementObject()
                     oAccount.Properties("Name") = sFields(0)
+                    oAccount.Properties("Domain") = Environment.MachineName
                     lAccounts.Add(oAccount)
                 End If
             Next
