@@ -18,11 +18,6 @@ Public Class frmScheduleShutDown
 
     Private Sub PopulateUsersComboBox()
         Try
-            Dim sDomainName As String = GetDomainName()
-            If sDomainName = "" Then
-                sDomainName = My.User.Name.Substring(0, InStr(My.User.Name, "\") - 1)
-            End If
-
             Dim search = New System.Management.ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_UserAccount")
             For Each user As System.Management.ManagementObject In search.Get
                 ' Each entry is the account's own DOMAIN\name, the form of My.User.Name, so the match

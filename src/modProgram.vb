@@ -129,13 +129,6 @@ Friend Module modProgram
     End Function
 
     ''' <summary>
-    ''' The domain of this computer's accounts, as it stands before the "\" of My.User.Name.
-    ''' </summary>
-    Public Function GetDomainName() As String
-        Return Environment.UserDomainName
-    End Function
-
-    ''' <summary>
     ''' The date in the system's regional short-date format, which is how schtasks reads /SD; with
     ''' the regional short time after it when bIncludeTime is True.
     ''' </summary>

@@ -14,10 +14,10 @@ Public Class ScheduledTaskTests
 
     <Fact>
     Public Sub DialogListsTheAccountsAndProposesAnHourAhead()
-        Dim lAccounts As List(Of String) = File.ReadAllLines("/etc/passwd").Select(Function(sLine) GetDomainName() & "\" & sLine.Split(":"c)(0)).OrderBy(Function(s) s).ToList()
+        Dim lAccounts As List(Of String) = File.ReadAllLines("/etc/passwd").Select(Function(sLine) Environment.MachineName & "\" & sLine.Split(":"c)(0)).OrderBy(Function(s) s).ToList()
         Using oForm As frmScheduleShutDown = OpenDialog()
             Assert.Equal(lAccounts, oForm.cboUserName.Items.Cast(Of String).OrderBy(Function(s) s))
-            Assert.Equal(GetDomainName() & "\" & Environment.UserName, oForm.cboUserName.Text)
+            Assert.Equal(Environment.UserDomainName & "\" & Environment.UserName, oForm.cboUserName.Text)
             Assert.InRange(oForm.dpDate.Value, Now.AddMinutes(59), Now.AddMinutes(61))
         End Using
     End Sub
