@@ -7,8 +7,7 @@ Friend Module modProgram
         Dim sRetVal As String = ""
         Try
             Dim oEncrypt As New Crypt_class(sEncryptionKey)
-            Dim sEncrypt As String = oEncrypt.EncryptData(sStringToEncrypt)
-            sRetVal = sEncrypt
+            sRetVal = oEncrypt.EncryptData(sStringToEncrypt)
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "EncryptString", ex.Message, Erl)
         End Try
@@ -22,11 +21,9 @@ Friend Module modProgram
     Public Function DecryptString(ByVal sStringToDecrypt As String) As String
         Dim sRetVal As String = ""
         Try
-            Dim sDecrypt As String = sStringToDecrypt
-            If sDecrypt = "" Then Return sDecrypt
+            If sStringToDecrypt = "" Then Return sStringToDecrypt
             Dim oDecrypt As New Crypt_class(sEncryptionKey)
-            Dim sUnEncrypt As String = oDecrypt.DecryptData(sDecrypt)
-            sRetVal = sUnEncrypt
+            sRetVal = oDecrypt.DecryptData(sStringToDecrypt)
         Catch ex As Exception
             WriteToErrorLog(msModuleName, "DecryptString", ex.Message, Erl)
         End Try
