@@ -11,12 +11,12 @@ Friend Module modError
     ''' Returns False instead of throwing when the log cannot be written, so a logging failure never
     ''' reaches the caller.
     ''' </summary>
-    Public Function WriteToErrorLog(ByVal sModulemName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
+    Public Function WriteToErrorLog(ByVal sModuleName As String, ByVal sRoutine As String, ByVal sText As String, Optional ByVal ERL As Long = 0) As Boolean
         Dim bRetval As Boolean = False
         Try
             Dim sMsg As String = ""
             sMsg = sMsg & "Date/Time: " & Format$(Now(), "yyyy-MM-dd HH:mm:ss") & vbCrLf
-            sMsg = sMsg & "Module Name: " & sModulemName & vbCrLf
+            sMsg = sMsg & "Module Name: " & sModuleName & vbCrLf
             sMsg = sMsg & "Routine: " & sRoutine & vbCrLf
             sMsg = sMsg & "Line Number: " & ERL & vbCrLf
             sMsg = sMsg & "Message: " & sText & vbCrLf
